@@ -28,8 +28,8 @@ Public Class frmMain
             Me.Close()
         ElseIf My.Application.CommandLineArgs.Contains("/test") Then
             Dim strTestDate As String
-            strTestDate = My.Application.CommandLineArgs(My.Application.CommandLineArgs.IndexOf("/test")).ToString
-            subSilentProcess(intFreeFile, strDate)
+            strTestDate = My.Application.CommandLineArgs(My.Application.CommandLineArgs.IndexOf("/test") + 1).ToString
+            subSilentProcess(intFreeFile, strTestDate)
         Else
             subShowEditing(intFreeFile)
         End If
@@ -313,7 +313,13 @@ Public Class frmMain
          MessageBoxDefaultButton.Button2 _
         ) = DialogResult.Yes Then
 
+            Dim nodParent As TreeNode
+            nodParent = tvwList.SelectedNode.Parent
             tvwList.SelectedNode.Remove()
+            ' When an entry is removed its date is selected, so the check below offers that date.
+            If nodParent IsNot Nothing Then
+                tvwList.SelectedNode = nodParent
+            End If
 
         End If
 
