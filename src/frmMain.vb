@@ -18,6 +18,14 @@ Public Class frmMain
         ' get a free file object
         intFreeFile = FreeFile()
 
+        ' On the first start there is no file yet, so one holding only the ThemePath line is
+        ' written.
+        If Dir(strFilePath) = "" Then
+            FileOpen(intFreeFile, strFilePath, OpenMode.Output)
+            PrintLine(intFreeFile, "ThemePath=")
+            FileClose(intFreeFile)
+        End If
+
         ' The file opened here is closed by whichever routine runs below. Each of them calls
         ' FileClose itself.
         FileOpen(intFreeFile, strFilePath, OpenMode.Input)
@@ -84,8 +92,11 @@ Public Class frmMain
                     ' before "=". The text after "=" is trimmed. Blank lines are skipped, and an
                     ' entry is applied only when Dir finds its alternate file.
                     If strDataIn <> "" And Dir(ThemePath & Trim(strDataIn.Substring(strDataIn.IndexOf("=") + 1))) <> "" Then
-                        ' The live file is deleted before the alternate is copied over it.
-                        Kill(ThemePath & Trim(strDataIn.Substring(0, strDataIn.IndexOf("=") - 1)))
+                        ' The live file is deleted, when there is one, before the alternate is
+                        ' copied over it.
+                        If Dir(ThemePath & Trim(strDataIn.Substring(0, strDataIn.IndexOf("=") - 1))) <> "" Then
+                            Kill(ThemePath & Trim(strDataIn.Substring(0, strDataIn.IndexOf("=") - 1)))
+                        End If
                         FileCopy(ThemePath & Trim(strDataIn.Substring(strDataIn.IndexOf("=") + 1)), ThemePath & Trim(strDataIn.Substring(0, strDataIn.IndexOf("=") - 1)))
                     End If
 
@@ -269,8 +280,9 @@ Public Class frmMain
         cmdAddUpdate.Enabled = True
 
         ' Clearing the selection means Add creates a new date instead of changing the selected
-        ' one.
+        ' one, and leaves no date to add a file to.
         tvwList.SelectedNode = Nothing
+        cmdAddFile.Enabled = False
 
         txtDate.Select()
 
@@ -325,7 +337,7 @@ Public Class frmMain
 
         ' If the selected node is now a date with no entries, the user is offered removal of that
         ' date too.
-        If tvwList.SelectedNode IsNot Nothing AndAlso tvwList.SelectedNode.Level = 0 And tvwList.SelectedNode.Nodes.Count = 0 Then
+        If tvwList.SelectedNode IsNot Nothing AndAlso tvwList.SelectedNode.Level = 0 AndAlso tvwList.SelectedNode.Nodes.Count = 0 Then
             ' have all child items as well delete the date
             If MessageBox.Show( _
              "Do you want to delete the whole " & tvwList.SelectedNode.Text & " date entry?", _
@@ -339,6 +351,12 @@ Public Class frmMain
 
             End If
 
+        End If
+
+        ' With nothing left selected there is nothing to update, delete or add a file to.
+        If tvwList.SelectedNode Is Nothing Then
+            HandleListExit()
+            cmdAddFile.Enabled = False
         End If
 
     End Sub

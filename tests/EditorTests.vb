@@ -38,6 +38,13 @@ Public Class EditorTests
         Assert.Equal("Default", tvwList.Nodes(2).Text)
         Assert.Equal("FileX = AltFileX", tvwList.Nodes(2).Nodes(0).Text)
         frmEditor.Close()
+
+        ' On the first start there is no file yet: the editor still opens, with Default.
+        File.Delete(strFilePath)
+        frmEditor = New frmMain
+        frmEditor.Show()
+        Assert.Equal("Default", Tree(frmEditor).Nodes(0).Text)
+        frmEditor.Close()
     End Sub
 
     <Fact>
@@ -99,6 +106,10 @@ Public Class EditorTests
         Type(frmEditor, "txtAltFile", "")
         Click(frmEditor, "cmdAddUpdate")
         Assert.Equal(1, tvwList.Nodes(0).Nodes.Count)
+
+        ' Add New Date clears the selection, so there is no date to add a file to.
+        Click(frmEditor, "cmdAddDate")
+        Assert.False(frmEditor.Controls("cmdAddFile").Enabled)
         frmEditor.Close()
     End Sub
 
@@ -149,6 +160,18 @@ Public Class EditorTests
         Assert.Equal(2, tvwList.Nodes.Count)
         Assert.Equal("2/Jan", tvwList.Nodes(0).Text)
         Assert.Equal("Default", tvwList.Nodes(1).Text)
+        frmEditor.Close()
+
+        ' Deleting the last node leaves nothing selected.
+        frmEditor = OpenEditor("ThemePath=" & vbCrLf & "[Default]" & vbCrLf)
+        tvwList = Tree(frmEditor)
+        objAnswer.Start()
+        tvwList.SelectedNode = tvwList.Nodes(0)
+        Click(frmEditor, "cmdDelete")
+        objAnswer.Stop()
+        Assert.Equal(0, tvwList.Nodes.Count)
+        Assert.False(frmEditor.Controls("cmdAddUpdate").Enabled)
+        Assert.False(frmEditor.Controls("cmdAddFile").Enabled)
         frmEditor.Close()
     End Sub
 
