@@ -207,7 +207,6 @@ Public Class frmMain
 
         cmdDelete.Enabled = True
         cmdAddFile.Enabled = (nodSelectedNode.Level = 0)
-        cmdAddFile.Enabled = (nodSelectedNode.Level = 0)
         lblDate.Enabled = (nodSelectedNode.Level = 0)
         txtDate.Enabled = (nodSelectedNode.Level = 0)
         lblFile.Enabled = Not (nodSelectedNode.Level = 0)
