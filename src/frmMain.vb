@@ -36,7 +36,7 @@ Public Class frmMain
             Me.Close()
         ElseIf My.Application.CommandLineArgs.Contains("/test") Then
             Dim strTestDate As String
-            strTestDate = My.Application.CommandLineArgs(My.Application.CommandLineArgs.IndexOf("/test") + 1).ToString
+            strTestDate = My.Application.CommandLineArgs(My.Application.CommandLineArgs.IndexOf("/test") + 1)
             subSilentProcess(intFreeFile, strTestDate)
         Else
             subShowEditing(intFreeFile)
